@@ -1,0 +1,19 @@
+Public Class frmOption
+    Private Sub frmOption_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
+        ckbxGroupDlgShowFirst.Checked = My.Settings.GroupDlgNotShowFirst
+
+        ' Codes 65 to 90 are the letters A to Z; a saved HotKey outside them leaves nothing
+        ' selected.
+        For i As Integer = 65 To 90
+            Dim iIndex As Integer = cmbxHotKey.Items.Add(Chr(i))
+            If My.Settings.HotKey = i Then
+                cmbxHotKey.SelectedIndex = iIndex
+            End If
+        Next
+    End Sub
+
+    Private Sub bntOK_Click(sender As System.Object, e As System.EventArgs) Handles bntOK.Click
+        Me.DialogResult = System.Windows.Forms.DialogResult.OK
+        Me.Close()
+    End Sub
+End Class
