@@ -12,7 +12,7 @@ Public Class CommonFunctionCass
 
         '' Application Database Folder \User\Application Data
         strApplicationData = Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData)
-        strAppPath = strApplicationData + "\" + strAppName
+        strAppPath = IO.Path.Combine(strApplicationData, strAppName)
 
         If IO.Directory.Exists(strAppPath) = False Then
             IO.Directory.CreateDirectory(strAppPath)

@@ -15,7 +15,7 @@ Public Class frmBGISelecter
     Private Sub AddImageFiles()
 
         Dim strAplicationPath As String = CommonFunctionCass.GetAppPath(AppConstClass.APP_NAME)
-        Dim strImgPath As String = strAplicationPath + "\Img"
+        Dim strImgPath As String = IO.Path.Combine(strAplicationPath, "Img")
         ' Subfolders are searched too; the Img folder must exist or GetFiles throws.
         Dim strFiles() As String = IO.Directory.GetFiles(strImgPath, "*.gif", IO.SearchOption.AllDirectories)
         

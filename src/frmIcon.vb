@@ -272,10 +272,28 @@ Partial Public Class frmIcon
         If (e.Button And MouseButtons.Right) = MouseButtons.Right Then
             ' Delete is disabled when this tile is the only child of its XML parent, so a group is
             ' never left empty.
-            If m_xmlElm.ParentNode.ChildNodes.Count <= 1 Then
-                tsmiDeleteIcon.Enabled = False
-            End If
+            tsmiDeleteIcon.Enabled = m_xmlElm.ParentNode.ChildNodes.Count > 1
             cmsIcon.Show(pbxIcon, New Point(e.X, e.Y))
+        End If
+    End Sub
+
+    ''' <summary>アイコンの背景のピクチャーボックス上でマウスボタンが押された時</summary>
+    ''' <remarks>
+    ''' ドラッグの起点を記録する。ゲーム中は左クリックでアイコンに当たり、Ctrlキーが押されていれば近くのアイコンをくっつける。
+    ''' </remarks>
+    Private Sub pbxBackImg_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        m_pointMouse = e.Location
+        m_bIsMouseDownRight = (e.Button And MouseButtons.Right) = MouseButtons.Right
+
+        If (e.Button And MouseButtons.Left) = MouseButtons.Left Then
+            If m_frmToyLauncher.GamePlaying Then
+                If Not m_bGameDead Then
+                    m_nGameHitCount -= 1
+                    m_bGameDead = m_nGameHitCount <= 0
+                End If
+            ElseIf m_bCtrlKey Then
+                m_frmToyLauncher.StickIcon(Me)
+            End If
         End If
     End Sub
 
@@ -532,8 +550,7 @@ Partial Public Class frmIcon
     End Sub
 
     Private Sub tsmiSampleImage_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsmiSampleImage.Click
-        ' "/n," opens a new Explorer window on the img folder under the application path.
-        System.Diagnostics.Process.Start("Explorer.exe", "/n, " & CommonFunctionCass.GetAppPath(AppConstClass.APP_NAME) & "\img")
+        m_frmToyLauncher.ShowBGISelecter()
     End Sub
 
     ''' <summary>アイコン保存メニュークリック時</summary>

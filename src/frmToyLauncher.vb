@@ -636,6 +636,19 @@ Public Class frmToyLauncher
 
         Timer1.Interval = 500
         Timer1.Start()
+
+        Dim frmGameTimer As New frmGame
+        frmGameTimer.Show(Me)
+    End Sub
+
+    ''' <summary>
+    ''' サンプル画像画面を表示する。閉じられていれば作り直す。
+    ''' </summary>
+    Public Sub ShowBGISelecter()
+        If m_frmBGISelecter Is Nothing OrElse m_frmBGISelecter.IsDisposed Then
+            m_frmBGISelecter = New frmBGISelecter
+        End If
+        m_frmBGISelecter.Show(Me)
     End Sub
 
     Private Sub frmToyLuncher_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Shown

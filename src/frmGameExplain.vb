@@ -1,0 +1,5 @@
+''' <summary>
+''' ミニゲームの説明ダイアログ。OKでゲームを開始する。
+''' </summary>
+Public Class frmGameExplain
+End Class
