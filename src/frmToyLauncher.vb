@@ -410,7 +410,7 @@ Public Class frmToyLauncher
             '壁紙をコピー
             frm.pbxIcon.Image = frmBaseIcon.pbxIcon.Image
             frm.BGImagePath = frmBaseIcon.BGImagePath
-            xmlElm.Attributes.Item("BGImagePath").Value = frmBaseIcon.BGImagePath
+            xmlElm.Attributes("BGImagePath").Value = frmBaseIcon.BGImagePath
         End If
 
         ' リストに追加
