@@ -6,6 +6,7 @@ cd "$(dirname "$0")"
 need=""
 command -v mono >/dev/null || need="$need mono-complete"
 command -v Xvfb >/dev/null || need="$need xvfb"
+command -v xdotool >/dev/null || need="$need xdotool"
 [ -f /usr/include/X11/Xlib.h ] || need="$need libx11-dev"
 if [ -n "$need" ]; then
   apt-get update -qq

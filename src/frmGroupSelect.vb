@@ -111,7 +111,11 @@ Public Class frmGroupSelect
 
         ' DeleteGroup takes no argument, so the launcher's current group must be the selected tab;
         ' it is deleted there before its page is removed.
-        m_frmToyLauncher.DeleteGroup()
+        If Not m_frmToyLauncher.DeleteGroup() Then
+            Exit Sub
+        End If
+        ' The tab control takes the focus first: Mono fails to remove a selected page that holds it.
+        tcGroup.Focus()
         tcGroup.TabPages.Remove(tcGroup.SelectedTab)
 
         tcGroup.TabPages(0).Select()

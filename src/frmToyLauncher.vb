@@ -344,13 +344,13 @@ Public Class frmToyLauncher
     ''' 一着最後のグループは除去できない。
     ''' </summary>
     ''' <remarks></remarks>
-    Public Sub DeleteGroup()
+    Public Function DeleteGroup() As Boolean
         Dim xmlElm As Xml.XmlElement = m_xmlDocLuncher.DocumentElement
-        ' At least one group is kept at all times.
+        ' At least one group is kept at all times; False tells the caller that nothing was deleted.
         If xmlElm.ChildNodes.Count <= 1 Then
             ' 現在最後の1グループは削除禁止
             MsgBox("グループは最低1つ必要です。", MsgBoxStyle.Critical, "警告")
-            Return
+            Return False
         End If
 
         ' いったんアイコンを消去
@@ -362,7 +362,8 @@ Public Class frmToyLauncher
         m_xmlElmGroupNow = CType(xmlElm.ChildNodes(0), Xml.XmlElement)
 
         Me.LoadIcons(m_xmlElmGroupNow)
-    End Sub
+        Return True
+    End Function
 
     ''' <summary>
     ''' 指定されたXMLエレメントに登録されてるアイコンを表示

@@ -1,0 +1,109 @@
+Imports System.Xml
+
+Public Class GroupTests
+    Private Shared Function GroupName(launcher As frmToyLauncher) As String
+        Return CType(Tiles(launcher)(0).thisXmlElm.ParentNode, XmlElement).GetAttribute("Name")
+    End Function
+
+    <Fact>
+    Sub GroupWindowIsHiddenAndShownFromTheMenuCtrlQAndItsOwnHide()
+        Dim launcher = Start()
+        Dim groups = GroupWindow(launcher)
+        Tiles(launcher)(0).tsmiGroup.PerformClick()
+        Assert.False(groups.Visible)
+        Press(Tiles(launcher)(0), Keys.Control Or Keys.Q)
+        Assert.True(groups.Visible)
+        groups.tsmiGroupHide.PerformClick()
+        Assert.False(groups.Visible)
+    End Sub
+
+    <Fact>
+    Sub AddStopsAtTheStandardLimitWithAWarning()
+        Dim launcher = Start()
+        Dim groups = GroupWindow(launcher)
+        For i = 2 To AppConstClass.STANDARD_GROUP_LIMIT
+            groups.tsmiGroupAdd.PerformClick()
+            Assert.Equal(i - 1, groups.tcGroup.SelectedIndex)
+            Assert.Equal(CType(groups.tcGroup.SelectedTab.Tag, XmlElement), Tiles(launcher).Single().thisXmlElm.ParentNode)
+        Next
+        Assert.Equal({"警告"}, Answer(Sub() groups.tsmiGroupAdd.PerformClick(), "OK"))
+        Assert.Equal(4, groups.tcGroup.TabCount)
+        Assert.Equal(4, launcher.xmlDocLuncher.DocumentElement.ChildNodes.Count)
+    End Sub
+
+    <Fact>
+    Sub OnlyTheFirstFourSavedGroupsGetTabsAtStandard()
+        Dim launcher = Start()
+        For i = 1 To 4
+            launcher.GroupAdd("G" & i)
+        Next
+        launcher.SaveIcons()
+        launcher = Start(False)
+        Assert.Equal(4, GroupWindow(launcher).tcGroup.TabCount)
+    End Sub
+
+    <Fact>
+    Sub DeleteAsksFirstAndRefusesTheLastGroup()
+        Dim launcher = Start()
+        Dim groups = GroupWindow(launcher)
+        groups.tsmiGroupAdd.PerformClick()
+        Assert.Equal({"グループ削除"}, Answer(Sub() groups.tsmiGroupDelete.PerformClick(), "Cancel"))
+        Assert.Equal(2, groups.tcGroup.TabCount)
+
+        Answer(Sub() groups.tsmiGroupDelete.PerformClick(), "OK")
+        Assert.Equal(1, groups.tcGroup.TabCount)
+        Assert.Equal(1, launcher.xmlDocLuncher.DocumentElement.ChildNodes.Count)
+        Assert.Equal(launcher.xmlDocLuncher.DocumentElement.FirstChild, Tiles(launcher).Single().thisXmlElm.ParentNode)
+
+        Assert.Equal({"グループ削除", "警告"}, Answer(Sub() groups.tsmiGroupDelete.PerformClick(), "OK", "OK"))
+        Assert.Equal(1, groups.tcGroup.TabCount)
+        Assert.Equal(1, launcher.xmlDocLuncher.DocumentElement.ChildNodes.Count)
+    End Sub
+
+    <Fact>
+    Sub RenameRefusesABlankName()
+        Dim launcher = Start()
+        Dim groups = GroupWindow(launcher)
+        Answer(Sub() groups.tsmiGroupRename.PerformClick(), Typed("おもちゃ"))
+        Assert.Equal("おもちゃ", groups.tcGroup.SelectedTab.Text)
+        Assert.Equal("おもちゃ", GroupName(launcher))
+
+        Answer(Sub() groups.tsmiGroupRename.PerformClick(), Typed("   "))
+        Assert.Equal("おもちゃ", groups.tcGroup.SelectedTab.Text)
+        Dim refused As Boolean = True
+        Assert.Equal({"エラー"}, Answer(Sub() refused = launcher.GroupRename(" "), "OK"))
+        Assert.False(refused)
+        Assert.Equal("おもちゃ", GroupName(launcher))
+    End Sub
+
+    <Fact>
+    Sub TabsAndCtrlArrowsSwitchTheShownGroup()
+        Dim launcher = Start()
+        Dim groups = GroupWindow(launcher)
+        For i = 1 To 3
+            groups.tsmiGroupAdd.PerformClick()
+        Next
+        groups.tcGroup.SelectedIndex = 0
+        Assert.Same(groups.tcGroup.TabPages(0).Tag, Tiles(launcher)(0).thisXmlElm.ParentNode)
+        Dim steps As New List(Of Tuple(Of Keys, Integer)) From {
+            Tuple.Create(Keys.Right, 1), Tuple.Create(Keys.Left, 0), Tuple.Create(Keys.Left, 3),
+            Tuple.Create(Keys.Right, 0), Tuple.Create(Keys.Down, 1), Tuple.Create(Keys.Up, 0)}
+        For Each s In steps
+            Press(Tiles(launcher)(0), Keys.Control Or s.Item1)
+            Assert.Equal(s.Item2, groups.tcGroup.SelectedIndex)
+            Assert.Same(groups.tcGroup.TabPages(s.Item2).Tag, Tiles(launcher).Single().thisXmlElm.ParentNode)
+        Next
+    End Sub
+
+    <Fact>
+    Sub ExportAndImportAreDisabledAtStandard()
+        Dim launcher = Start()
+        Dim groups = GroupWindow(launcher)
+        Mouse(groups.tcGroup, "OnMouseDown", MouseButtons.Right, 5, 5)
+        Mouse(groups.tcGroup, "OnMouseUp", MouseButtons.Right, 5, 5)
+        Assert.True(groups.cmsGroup.Visible)
+        Assert.False(groups.tsmiGroupExport.Enabled)
+        Assert.False(groups.tsmiGroupImport.Enabled)
+        groups.cmsGroup.Close()
+    End Sub
+End Class
