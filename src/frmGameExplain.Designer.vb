@@ -36,7 +36,7 @@ Partial Class frmGameExplain
         Me.lblExplain.Text = "アイコンが散らばって、蚊・芋虫・飛蝗・甲虫のように動き回ります。" & vbCrLf & _
             "クリックで捕まえてください。甲虫は3回クリックが必要です。" & vbCrLf & _
             "全部捕まえるとゲーム完了です。" & vbCrLf & _
-            "[Ctrl]+[Alt]+ホットキーでゲームを終了し、アイコンを元の位置に戻します。"
+            "[Ctrl]+[Alt]+ホットキーでゲームを終了し、元の位置に戻します。"
         '
         'btnOK
         '

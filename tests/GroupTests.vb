@@ -33,12 +33,10 @@ Public Class GroupTests
 
     <Fact>
     Sub OnlyTheFirstFourSavedGroupsGetTabsAtStandard()
-        Dim launcher = Start()
-        For i = 1 To 4
-            launcher.GroupAdd("G" & i)
-        Next
-        launcher.SaveIcons()
-        launcher = Start(False)
+        Start().Close()
+        Dim icon = "<Icon GUID=""g"" ProgramPath="""" BGImagePath="""" Left=""0"" Top=""0"" />"
+        IO.File.WriteAllText(LauncherFile(), "<DOC>" & String.Concat(Enumerable.Range(1, 5).Select(Function(i) "<Group Name=""G" & i & """>" & icon & "</Group>")) & "</DOC>")
+        Dim launcher = Start(False)
         Assert.Equal(4, GroupWindow(launcher).tcGroup.TabCount)
     End Sub
 
