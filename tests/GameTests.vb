@@ -1,19 +1,22 @@
 Imports System.IO
 
 Public Class GameTests
-    Private Shared Function PlayFromTheMenu() As frmToyLauncher
+    Private Shared Function ThreeTiles() As frmToyLauncher
         Dim launcher = Start()
         Press(Tiles(launcher)(0), Keys.Alt Or Keys.D)
         Press(Tiles(launcher)(0), Keys.Alt Or Keys.X)
+        Return launcher
+    End Function
+
+    Private Shared Function PlayFromTheMenu() As frmToyLauncher
+        Dim launcher = ThreeTiles()
         Assert.Equal({"ミニゲーム"}, Answer(Sub() Tiles(launcher)(0).tsmiGame.PerformClick(), "OK"))
         Return launcher
     End Function
 
     <Fact>
     Sub GameScattersTheTilesAndTheHotKeyPutsThemBack()
-        Dim launcher = Start()
-        Press(Tiles(launcher)(0), Keys.Alt Or Keys.D)
-        Press(Tiles(launcher)(0), Keys.Alt Or Keys.X)
+        Dim launcher = ThreeTiles()
         Answer(Sub() Tiles(launcher)(0).tsmiGame.PerformClick(), "Cancel")
         Assert.False(launcher.GamePlaying)
 

@@ -17,6 +17,13 @@ Public Class TileTests
         Return file
     End Function
 
+    ''' <summary>Starts with the first tile and one added to its right.</summary>
+    Private Shared Function TwoTiles() As frmToyLauncher
+        Dim launcher = Start()
+        Press(Tiles(launcher)(0), Keys.Alt Or Keys.D)
+        Return launcher
+    End Function
+
     <Fact>
     Sub AltLettersAddATileBesideInEightDirectionsWithTheSameBackground()
         Dim launcher = Start()
@@ -39,9 +46,8 @@ Public Class TileTests
 
     <Fact>
     Sub LeftDragMovesTheWholeClusterAndAltArrowMovesOneTile()
-        Dim launcher = Start()
+        Dim launcher = TwoTiles()
         Dim first = Tiles(launcher)(0)
-        Press(first, Keys.Alt Or Keys.D)
         Dim second = Tiles(launcher)(1)
         Dim before = {first.Location, second.Location}
         Mouse(first.pbxIcon, "OnMouseDown", MouseButtons.Left, 10, 10)
@@ -56,9 +62,8 @@ Public Class TileTests
 
     <Fact>
     Sub CtrlPressSticksANearTileEdgeToEdge()
-        Dim launcher = Start()
+        Dim launcher = TwoTiles()
         Dim first = Tiles(launcher)(0)
-        Press(first, Keys.Alt Or Keys.D)
         Dim second = Tiles(launcher)(1)
         second.Location = New Point(first.Right + 12, first.Top + 7)
         Mouse(first.pbxIcon, "OnMouseDown", MouseButtons.Left, 5, 5)
@@ -71,9 +76,8 @@ Public Class TileTests
 
     <Fact>
     Sub SwapExchangesPlacesWithTheNeighbourOnly()
-        Dim launcher = Start()
+        Dim launcher = TwoTiles()
         Dim first = Tiles(launcher)(0)
-        Press(first, Keys.Alt Or Keys.D)
         Dim second = Tiles(launcher)(1)
         Dim places = {first.Location, second.Location}
         first.tsmiSwapL.PerformClick()
@@ -115,9 +119,8 @@ Public Class TileTests
 
     <Fact>
     Sub CtrlDroppedImageBecomesTheBackgroundAndCanBeGivenToAll()
-        Dim launcher = Start()
+        Dim launcher = TwoTiles()
         Dim first = Tiles(launcher)(0)
-        Press(first, Keys.Alt Or Keys.D)
         Dim image = NewImage("tile-bg2.gif")
         Drop(first, DragDropEffects.Copy, image)
         Assert.NotNull(first.pbxIcon.Image)
