@@ -26,4 +26,4 @@ if [ -z "${DISPLAY:-}" ]; then
 fi
 export LD_LIBRARY_PATH="$PWD/stubs${LD_LIBRARY_PATH:+:$LD_LIBRARY_PATH}" PATH="$PATH:$PWD/stubs" MONO_IOMAP=all
 export XDG_CONFIG_HOME="$tmp/config" XDG_DATA_HOME="$tmp/data"
-dotnet test tests
+dotnet test tests "$@"

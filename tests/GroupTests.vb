@@ -104,4 +104,49 @@ Public Class GroupTests
         Assert.False(groups.tsmiGroupImport.Enabled)
         groups.cmsGroup.Close()
     End Sub
+
+    ''' <summary>A reply for the save and open dialogs: types the full file name, then clicks Save or Open.</summary>
+    Private Shared Function Chosen(file As String, button As String) As Action(Of Form)
+        Return Sub(dlg)
+                   dlg.Controls.OfType(Of ComboBox)().Single(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = file
+                   Click(dlg, button)
+               End Sub
+    End Function
+
+    <Fact>
+    Sub ExportAndImportAToyFileBehindTheProfessionalGrade()
+        Dim launcher = Start()
+        launcher.Grade = AppConstClass.GRADE_PROFESSIONAL
+        Dim groups = GroupWindow(launcher)
+        Mouse(groups.tcGroup, "OnMouseDown", MouseButtons.Right, 5, 5)
+        Mouse(groups.tcGroup, "OnMouseUp", MouseButtons.Right, 5, 5)
+        Assert.True(groups.tsmiGroupExport.Enabled)
+        Assert.True(groups.tsmiGroupImport.Enabled)
+        groups.cmsGroup.Close()
+
+        Dim folder = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString())).FullName
+        Dim exported = IO.Path.Combine(folder, "group.toy")
+        Assert.Equal("情報", Answer(Sub() groups.tsmiGroupExport.PerformClick(), Chosen(exported, "Save"), "OK").Last())
+        Dim doc As New XmlDocument
+        doc.Load(exported)
+        Dim group = CType(doc.DocumentElement.SelectSingleNode("Group"), XmlElement)
+        Assert.Equal(1, doc.DocumentElement.ChildNodes.Count)
+        Assert.Equal(GroupName(launcher), group.GetAttribute("Name"))
+        Assert.Equal(Tiles(launcher)(0).thisXmlElm.GetAttribute("GUID"), CType(group.FirstChild, XmlElement).GetAttribute("GUID"))
+
+        group.SetAttribute("Name", "Imported")
+        CType(group.FirstChild, XmlElement).SetAttribute("ProgramPath", IO.Path.Combine(folder, "missing.exe"))
+        Dim imported = IO.Path.Combine(folder, "imported.toy")
+        doc.Save(imported)
+        Answer(Sub() groups.tsmiGroupImport.PerformClick(), Chosen(imported, "Open"))
+        Assert.Equal("Imported", groups.tcGroup.TabPages(1).Text)
+        Dim tile = CType(launcher.xmlDocLuncher.DocumentElement.ChildNodes(1).FirstChild, XmlElement)
+        Assert.Equal("", tile.GetAttribute("ProgramPath"))
+
+        Dim broken = IO.Path.Combine(folder, "broken.toy")
+        IO.File.WriteAllText(broken, "not xml")
+        Assert.Equal("エラー", Answer(Sub() groups.tsmiGroupImport.PerformClick(), Chosen(broken, "Open"), "OK").Last())
+        Assert.Equal(2, groups.tcGroup.TabCount)
+        IO.Directory.Delete(folder, True)
+    End Sub
 End Class
