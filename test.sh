@@ -25,5 +25,7 @@ if [ -z "${DISPLAY:-}" ]; then
   sleep 1
 fi
 export LD_LIBRARY_PATH="$PWD/stubs${LD_LIBRARY_PATH:+:$LD_LIBRARY_PATH}" PATH="$PATH:$PWD/stubs" MONO_IOMAP=all
-export XDG_CONFIG_HOME="$tmp/config" XDG_DATA_HOME="$tmp/data"
+# Mono's file dialogs start in the desktop folder and warn when it is missing: the run has its own.
+mkdir -p "$tmp/desktop"
+export XDG_CONFIG_HOME="$tmp/config" XDG_DATA_HOME="$tmp/data" XDG_DESKTOP_DIR="$tmp/desktop"
 dotnet test tests "$@"
