@@ -41,8 +41,10 @@ Public Class frmBGISelecter
         If IO.File.Exists(strFilePath) Then
             ' Images are keyed by full path, so a file listed twice shares one bitmap.
             If Not Me.ImageList1.Images.ContainsKey(strFilePath) Then
-                Dim Bimp As New Bitmap(strFilePath)
-                Me.ImageList1.Images.Add(strFilePath, Bimp)
+                ' The list keeps a copy, so the file is closed again.
+                Using Bimp As New Bitmap(strFilePath)
+                    Me.ImageList1.Images.Add(strFilePath, New Bitmap(Bimp))
+                End Using
             End If
         End If
 

@@ -241,12 +241,16 @@ Partial Public Class frmIcon
                     MsgBox("このファイルは画像ファイルではありません。", MsgBoxStyle.Critical, "エラー")
                 End Try
             ElseIf e.Effect = DragDropEffects.Move Then
-                m_strProgramPath = astrFiles(0)
-                ' The program's associated icon is read at drop time, and the repaint draws it
-                ' with the new name.
-                m_Icon = Icon.ExtractAssociatedIcon(astrFiles(0))
-                m_xmlElm.SetAttribute("ProgramPath", astrFiles(0))
-                pbxIcon.Invalidate()
+                Try
+                    ' The program's associated icon is read first, so a drop that has none (a
+                    ' folder) leaves the path and XML unchanged; the repaint draws the new name.
+                    m_Icon = Icon.ExtractAssociatedIcon(astrFiles(0))
+                    m_strProgramPath = astrFiles(0)
+                    m_xmlElm.SetAttribute("ProgramPath", astrFiles(0))
+                    pbxIcon.Invalidate()
+                Catch ex As Exception
+                    MsgBox("このファイルは登録できません。", MsgBoxStyle.Critical, "エラー")
+                End Try
             End If
         End If
     End Sub

@@ -65,7 +65,9 @@ Public Class frmToyLauncher
     ''' SaveIcons runs while the icon forms still exist.
     ''' </summary>
     Private Sub frmToyLuncher_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
-        Me.SaveIcons()
+        If Not Me.SaveIcons() Then
+            MsgBox("保存に失敗しました。", MsgBoxStyle.Critical, "エラー")
+        End If
         My.Settings.frmGroupLeft = m_frmGroupSelect.Left
         My.Settings.frmGroupTop = m_frmGroupSelect.Top
         My.Settings.frmGroupWidth = m_frmGroupSelect.Width
@@ -116,15 +118,16 @@ Public Class frmToyLauncher
 
             xmlElmRoot = m_xmlDocLuncher.DocumentElement
 
+            ' GroupAdd shows the new group's blank icon itself, so only a loaded group is shown here.
             If xmlElmRoot.ChildNodes.Count = 0 Then
                 xmlElmStert = Me.GroupAdd("")
             Else
                 '最初のグループを読込
                 xmlElmStert = CType(xmlElmRoot.ChildNodes(0), Xml.XmlElement)
+                Me.LoadIcons(xmlElmStert)
             End If
 
             m_xmlElmGroupNow = xmlElmStert
-            Me.LoadIcons(xmlElmStert)
         End If
 
         m_frmGroupSelect = New frmGroupSelect
@@ -206,7 +209,7 @@ Public Class frmToyLauncher
         xmlElmRoot.AppendChild(xmlElm)
 
         'アイコンを作成して登録する
-        GropuChange(CType(xmlElmRoot.ChildNodes(0), Xml.XmlElement))
+        GropuChange(xmlElm)
 
         Return xmlElm
     End Function
@@ -346,8 +349,9 @@ Public Class frmToyLauncher
     ''' <remarks></remarks>
     Public Function DeleteGroup() As Boolean
         Dim xmlElm As Xml.XmlElement = m_xmlDocLuncher.DocumentElement
-        ' At least one group is kept at all times; False tells the caller that nothing was deleted.
-        If xmlElm.ChildNodes.Count <= 1 Then
+        ' At least one group, and one tab, is kept at all times (groups past the Standard limit have
+        ' no tab); False tells the caller that nothing was deleted.
+        If xmlElm.ChildNodes.Count <= 1 OrElse m_frmGroupSelect.tcGroup.TabCount <= 1 Then
             ' 現在最後の1グループは削除禁止
             MsgBox("グループは最低1つ必要です。", MsgBoxStyle.Critical, "警告")
             Return False

@@ -32,12 +32,18 @@ Public Class GroupTests
     End Sub
 
     <Fact>
-    Sub OnlyTheFirstFourSavedGroupsGetTabsAtStandard()
+    Sub OnlyTheFirstFourSavedGroupsGetTabsAtStandardAndTheLastTabIsKept()
         Start().Close()
         Dim icon = "<Icon GUID=""g"" ProgramPath="""" BGImagePath="""" Left=""0"" Top=""0"" />"
         IO.File.WriteAllText(LauncherFile(), "<DOC>" & String.Concat(Enumerable.Range(1, 5).Select(Function(i) "<Group Name=""G" & i & """>" & icon & "</Group>")) & "</DOC>")
         Dim launcher = Start(False)
-        Assert.Equal(4, GroupWindow(launcher).tcGroup.TabCount)
+        Dim groups = GroupWindow(launcher)
+        Assert.Equal(4, groups.tcGroup.TabCount)
+        For i = 1 To 3
+            Answer(Sub() groups.tsmiGroupDelete.PerformClick(), "OK")
+        Next
+        Assert.Equal({"グループ削除", "警告"}, Answer(Sub() groups.tsmiGroupDelete.PerformClick(), "OK", "OK"))
+        Assert.Equal(1, groups.tcGroup.TabCount)
     End Sub
 
     <Fact>

@@ -88,13 +88,15 @@ Public Class TileTests
     End Sub
 
     <Fact>
-    Sub DroppedProgramIsLaunchedByDoubleClick()
+    Sub DroppedProgramIsLaunchedByDoubleClickAndADroppedFolderIsRefused()
         Dim launcher = Start()
         Dim tile = Tiles(launcher)(0)
         Dim ran = Path.Combine(Path.GetTempPath(), "tile-ran.txt")
         File.Delete(ran)
         Dim script = NewFile("tile-program.sh", "#!/bin/sh" & vbLf & "echo ran > '" & ran & "'" & vbLf)
         Process.Start("chmod", "+x " & script).WaitForExit()
+        Assert.Equal({"エラー"}, Answer(Sub() Drop(tile, DragDropEffects.Move, Path.GetTempPath()), "OK"))
+        Assert.Equal("", tile.ProgramPath)
         Drop(tile, DragDropEffects.Move, script)
         Assert.Equal(script, tile.ProgramPath)
         Assert.Equal(script, tile.thisXmlElm.GetAttribute("ProgramPath"))
