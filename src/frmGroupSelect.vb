@@ -61,7 +61,7 @@ Public Class frmGroupSelect
     Private Sub tcGroup_Selected(sender As Object, e As TabControlEventArgs) Handles tcGroup.Selected
         ' Tag holds the group element that NewTab stored on the page.
         Dim xmlElm As XmlElement = tcGroup.SelectedTab.Tag
-        m_frmToyLauncher.GropuChange(xmlElm)
+        m_frmToyLauncher.GroupChange(xmlElm)
     End Sub
 
     ''' <summary>

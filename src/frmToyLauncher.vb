@@ -108,7 +108,7 @@ Public Class frmToyLauncher
         Dim xmlElmStert As Xml.XmlElement
         Dim xmlElmRoot As Xml.XmlElement
         ' On first run NewXml creates the root, and GroupAdd adds the default group and, through
-        ' GropuChange, one centered blank icon; the file is first written from inside GroupAdd.
+        ' GroupChange, one centered blank icon; the file is first written from inside GroupAdd.
         If Not System.IO.File.Exists(strFileName) Then
             xmlElmRoot = XmlFunc.NewXml(m_xmlDocLuncher)
             xmlElmStert = Me.GroupAdd("")
@@ -209,7 +209,7 @@ Public Class frmToyLauncher
         xmlElmRoot.AppendChild(xmlElm)
 
         'アイコンを作成して登録する
-        GropuChange(xmlElm)
+        GroupChange(xmlElm)
 
         Return xmlElm
     End Function
@@ -240,7 +240,7 @@ Public Class frmToyLauncher
     ''' </summary>
     ''' <param name="xmlElmGroupChange">現在のグループのXMLノード</param>
     ''' <remarks></remarks>
-    Public Function GropuChange(ByVal xmlElmGroupChange As Xml.XmlElement) As Boolean
+    Public Function GroupChange(ByVal xmlElmGroupChange As Xml.XmlElement) As Boolean
         ' Current positions are saved before the forms are closed; if saving fails, the current
         ' group stays shown and False is returned.
         If Not Me.SaveIcons() Then
