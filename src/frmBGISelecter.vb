@@ -14,8 +14,8 @@ Public Class frmBGISelecter
 
     Private Sub AddImageFiles()
 
-        Dim strAplicationPath As String = CommonFunctionCass.GetAppPath(AppConstClass.APP_NAME)
-        Dim strImgPath As String = IO.Path.Combine(strAplicationPath, "Img")
+        Dim strApplicationPath As String = CommonFunctionCass.GetAppPath(AppConstClass.APP_NAME)
+        Dim strImgPath As String = IO.Path.Combine(strApplicationPath, "Img")
         ' Subfolders are searched too; the Img folder must exist or GetFiles throws.
         Dim strFiles() As String = IO.Directory.GetFiles(strImgPath, "*.gif", IO.SearchOption.AllDirectories)
         

@@ -9,7 +9,7 @@ Public Class frmGroupSelect
         ' line fails.
         m_frmToyLauncher = Me.Owner
 
-        Dim xmlGroup As XmlElement = m_frmToyLauncher.xmlDocLuncher.DocumentElement
+        Dim xmlGroup As XmlElement = m_frmToyLauncher.xmlDocLauncher.DocumentElement
 
         Dim nIx As Integer = 0
         ' Every child of the root must be an element, since each one is cast to XmlElement.

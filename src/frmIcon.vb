@@ -103,7 +103,7 @@ Partial Public Class frmIcon
         pbxIcon.Invalidate()
     End Sub
 
-    Private Sub ToyLuncher_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub frmIcon_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         ' The tile size comes from AppConstClass and replaces the designer's 57x57.
         Me.Width = AppConstClass.IconWidth
         Me.Height = AppConstClass.IconHeight

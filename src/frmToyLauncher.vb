@@ -22,7 +22,7 @@ Public Class frmToyLauncher
     Private m_bVisibleGroupSelect As Boolean = False
     Private m_bVisibleIcons As Boolean = True
     Private m_listIcons As New List(Of frmIcon)
-    Private m_xmlDocLuncher As Xml.XmlDocument
+    Private m_xmlDocLauncher As Xml.XmlDocument
     ''' <summary>
     ''' The group whose icons are shown; new icon elements are appended here.
     ''' </summary>
@@ -64,7 +64,7 @@ Public Class frmToyLauncher
     ''' <summary>
     ''' SaveIcons runs while the icon forms still exist.
     ''' </summary>
-    Private Sub frmToyLuncher_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
+    Private Sub frmToyLauncher_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         If Not Me.SaveIcons() Then
             MsgBox("保存に失敗しました。", MsgBoxStyle.Critical, "エラー")
         End If
@@ -81,7 +81,7 @@ Public Class frmToyLauncher
         GlobalDeleteAtom(m_hotkeyID)
     End Sub
 
-    Private Sub frmToyLuncher_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmToyLauncher_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         'ホットキー 登録
         'グローバルアトムを登録（この部分を自分のユニークな文字列に変更の事）
@@ -101,33 +101,33 @@ Public Class frmToyLauncher
 
         Dim strPath As String = CommonFunctionCass.GetAppPath(AppConstClass.APP_NAME)
         Dim strFileName As String = strPath + "\" + "Launcher.xml"
-        m_xmlDocLuncher = New Xml.XmlDocument
+        m_xmlDocLauncher = New Xml.XmlDocument
         ' With no resolver, DTDs and external entities referenced by the file are not fetched.
-        m_xmlDocLuncher.XmlResolver = Nothing
+        m_xmlDocLauncher.XmlResolver = Nothing
 
-        Dim xmlElmStert As Xml.XmlElement
+        Dim xmlElmStart As Xml.XmlElement
         Dim xmlElmRoot As Xml.XmlElement
         ' On first run NewXml creates the root, and GroupAdd adds the default group and, through
         ' GroupChange, one centered blank icon; the file is first written from inside GroupAdd.
         If Not System.IO.File.Exists(strFileName) Then
-            xmlElmRoot = XmlFunc.NewXml(m_xmlDocLuncher)
-            xmlElmStert = Me.GroupAdd("")
-            m_xmlElmGroupNow = xmlElmStert
+            xmlElmRoot = XmlFunc.NewXml(m_xmlDocLauncher)
+            xmlElmStart = Me.GroupAdd("")
+            m_xmlElmGroupNow = xmlElmStart
         Else
-            m_xmlDocLuncher.Load(strFileName)
+            m_xmlDocLauncher.Load(strFileName)
 
-            xmlElmRoot = m_xmlDocLuncher.DocumentElement
+            xmlElmRoot = m_xmlDocLauncher.DocumentElement
 
             ' GroupAdd shows the new group's blank icon itself, so only a loaded group is shown here.
             If xmlElmRoot.ChildNodes.Count = 0 Then
-                xmlElmStert = Me.GroupAdd("")
+                xmlElmStart = Me.GroupAdd("")
             Else
                 '最初のグループを読込
-                xmlElmStert = CType(xmlElmRoot.ChildNodes(0), Xml.XmlElement)
-                Me.LoadIcons(xmlElmStert)
+                xmlElmStart = CType(xmlElmRoot.ChildNodes(0), Xml.XmlElement)
+                Me.LoadIcons(xmlElmStart)
             End If
 
-            m_xmlElmGroupNow = xmlElmStert
+            m_xmlElmGroupNow = xmlElmStart
         End If
 
         m_frmGroupSelect = New frmGroupSelect
@@ -182,7 +182,7 @@ Public Class frmToyLauncher
         Next
 
         Try
-            m_xmlDocLuncher.Save(strPath & "\Launcher.xml")
+            m_xmlDocLauncher.Save(strPath & "\Launcher.xml")
 
             Return True
         Catch ex As Exception
@@ -201,9 +201,9 @@ Public Class frmToyLauncher
 
         Dim xmlAttr As Xml.XmlAttribute
         ' Requires the root element to exist, so NewXml or Load must have run first.
-        Dim xmlElmRoot As Xml.XmlElement = m_xmlDocLuncher.DocumentElement
-        Dim xmlElm As Xml.XmlElement = m_xmlDocLuncher.CreateElement("Group")
-        xmlAttr = m_xmlDocLuncher.CreateAttribute("Name")
+        Dim xmlElmRoot As Xml.XmlElement = m_xmlDocLauncher.DocumentElement
+        Dim xmlElm As Xml.XmlElement = m_xmlDocLauncher.CreateElement("Group")
+        xmlAttr = m_xmlDocLauncher.CreateAttribute("Name")
         xmlAttr.Value = strNewGroupName
         xmlElm.Attributes.Append(xmlAttr)
         xmlElmRoot.AppendChild(xmlElm)
@@ -348,7 +348,7 @@ Public Class frmToyLauncher
     ''' </summary>
     ''' <remarks></remarks>
     Public Function DeleteGroup() As Boolean
-        Dim xmlElm As Xml.XmlElement = m_xmlDocLuncher.DocumentElement
+        Dim xmlElm As Xml.XmlElement = m_xmlDocLauncher.DocumentElement
         ' At least one group, and one tab, is kept at all times (groups past the Standard limit have
         ' no tab); False tells the caller that nothing was deleted.
         If xmlElm.ChildNodes.Count <= 1 OrElse m_frmGroupSelect.tcGroup.TabCount <= 1 Then
@@ -427,10 +427,10 @@ Public Class frmToyLauncher
 
     Private Function NewXmlElm(ByVal frm As frmIcon) As Xml.XmlElement
         Dim xmlAttr As Xml.XmlAttribute
-        Dim xmlElm As Xml.XmlElement = m_xmlDocLuncher.CreateElement("Icon")
+        Dim xmlElm As Xml.XmlElement = m_xmlDocLauncher.CreateElement("Icon")
 
         ' GUID
-        xmlAttr = m_xmlDocLuncher.CreateAttribute("GUID")
+        xmlAttr = m_xmlDocLauncher.CreateAttribute("GUID")
         ' The GUID identifies the icon; MoveCluster and StickIcon compare it to skip the icon that
         ' triggered them.
         Dim uuid As Guid = Guid.NewGuid
@@ -438,23 +438,23 @@ Public Class frmToyLauncher
         xmlElm.Attributes.Append(xmlAttr)
 
         ' ミニ・ランチャー
-        xmlAttr = m_xmlDocLuncher.CreateAttribute("ProgramPath")
+        xmlAttr = m_xmlDocLauncher.CreateAttribute("ProgramPath")
         xmlAttr.Value = ""
         xmlElm.Attributes.Append(xmlAttr)
 
         ' BackGroundImageの保存先
-        xmlAttr = m_xmlDocLuncher.CreateAttribute("BGImagePath")
+        xmlAttr = m_xmlDocLauncher.CreateAttribute("BGImagePath")
         xmlAttr.Value = ""
         xmlElm.Attributes.Append(xmlAttr)
 
         ' Left
-        xmlAttr = m_xmlDocLuncher.CreateAttribute("Left")
+        xmlAttr = m_xmlDocLauncher.CreateAttribute("Left")
 
         xmlAttr.Value = (My.Computer.Screen.WorkingArea.Width - frm.Width()) \ 2
         xmlElm.Attributes.Append(xmlAttr)
 
         ' Top
-        xmlAttr = m_xmlDocLuncher.CreateAttribute("Top")
+        xmlAttr = m_xmlDocLauncher.CreateAttribute("Top")
         xmlAttr.Value = (My.Computer.Screen.WorkingArea.Height - frm.Height()) \ 2
         xmlElm.Attributes.Append(xmlAttr)
 
@@ -467,9 +467,9 @@ Public Class frmToyLauncher
         Return xmlElm
     End Function
 
-    Public ReadOnly Property xmlDocLuncher() As Xml.XmlDocument
+    Public ReadOnly Property xmlDocLauncher() As Xml.XmlDocument
         Get
-            Return m_xmlDocLuncher
+            Return m_xmlDocLauncher
         End Get
     End Property
 
@@ -656,7 +656,7 @@ Public Class frmToyLauncher
         m_frmBGISelecter.Show(Me)
     End Sub
 
-    Private Sub frmToyLuncher_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Shown
+    Private Sub frmToyLauncher_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Shown
         ' ウィンドウとは無縁な存在なので
         ' アイコンの移動量を計測できるように
         ' 見えなくしておく
@@ -855,9 +855,9 @@ Public Class frmToyLauncher
             Dim xmlElmRoot As Xml.XmlElement = xmlDoc.DocumentElement
             ' Only the first child of the imported root is taken and appended after the existing
             ' groups; GUIDs are kept as in the file.
-            xmlElmGroup = CType(m_xmlDocLuncher.ImportNode(xmlElmRoot.ChildNodes(0), True), Xml.XmlElement)
+            xmlElmGroup = CType(m_xmlDocLauncher.ImportNode(xmlElmRoot.ChildNodes(0), True), Xml.XmlElement)
 
-            Dim xmlElm As Xml.XmlElement = m_xmlDocLuncher.DocumentElement
+            Dim xmlElm As Xml.XmlElement = m_xmlDocLauncher.DocumentElement
             xmlElm.AppendChild(xmlElmGroup)
 
             Dim xmlElmIcon As Xml.XmlElement

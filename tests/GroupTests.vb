@@ -28,7 +28,7 @@ Public Class GroupTests
         Next
         Assert.Equal({"警告"}, Answer(Sub() groups.tsmiGroupAdd.PerformClick(), "OK"))
         Assert.Equal(4, groups.tcGroup.TabCount)
-        Assert.Equal(4, launcher.xmlDocLuncher.DocumentElement.ChildNodes.Count)
+        Assert.Equal(4, launcher.xmlDocLauncher.DocumentElement.ChildNodes.Count)
     End Sub
 
     <Fact>
@@ -56,12 +56,12 @@ Public Class GroupTests
 
         Answer(Sub() groups.tsmiGroupDelete.PerformClick(), "OK")
         Assert.Equal(1, groups.tcGroup.TabCount)
-        Assert.Equal(1, launcher.xmlDocLuncher.DocumentElement.ChildNodes.Count)
-        Assert.Equal(launcher.xmlDocLuncher.DocumentElement.FirstChild, Tiles(launcher).Single().thisXmlElm.ParentNode)
+        Assert.Equal(1, launcher.xmlDocLauncher.DocumentElement.ChildNodes.Count)
+        Assert.Equal(launcher.xmlDocLauncher.DocumentElement.FirstChild, Tiles(launcher).Single().thisXmlElm.ParentNode)
 
         Assert.Equal({"グループ削除", "警告"}, Answer(Sub() groups.tsmiGroupDelete.PerformClick(), "OK", "OK"))
         Assert.Equal(1, groups.tcGroup.TabCount)
-        Assert.Equal(1, launcher.xmlDocLuncher.DocumentElement.ChildNodes.Count)
+        Assert.Equal(1, launcher.xmlDocLauncher.DocumentElement.ChildNodes.Count)
     End Sub
 
     <Fact>
@@ -146,7 +146,7 @@ Public Class GroupTests
         doc.Save(imported)
         Answer(Sub() groups.tsmiGroupImport.PerformClick(), Chosen(imported, "Open"))
         Assert.Equal("Imported", groups.tcGroup.TabPages(1).Text)
-        Dim tile = CType(launcher.xmlDocLuncher.DocumentElement.ChildNodes(1).FirstChild, XmlElement)
+        Dim tile = CType(launcher.xmlDocLauncher.DocumentElement.ChildNodes(1).FirstChild, XmlElement)
         Assert.Equal("", tile.GetAttribute("ProgramPath"))
 
         Dim broken = IO.Path.Combine(folder, "broken.toy")
