@@ -43,7 +43,7 @@ Public Class frmAbout
         Me.Close()
     End Sub
 
-    Private Sub llbURL_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lblURL.Click
+    Private Sub lblURL_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lblURL.Click
         Dim ex As Exception
         Try
             ' Process.Start hands the label text to the shell's default handler; any failure shows
@@ -54,7 +54,7 @@ Public Class frmAbout
         End Try
     End Sub
 
-    Private Sub lbURLHelp_LinkClicked(sender As System.Object, e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lblURLHelp.LinkClicked
+    Private Sub lblURLHelp_LinkClicked(sender As System.Object, e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lblURLHelp.LinkClicked
         Dim ex As Exception
         Try
             System.Diagnostics.Process.Start(Me.lblURLHelp.Text)

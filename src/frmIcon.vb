@@ -24,7 +24,7 @@ Partial Public Class frmIcon
     Public Sub New()
         InitializeComponent()
         ' MouseDown is wired here rather than with Handles on the handler.
-        AddHandler pbxIcon.MouseDown, AddressOf pbxBackImg_MouseDown
+        AddHandler pbxIcon.MouseDown, AddressOf pbxIcon_MouseDown
     End Sub
 
     Public Property thisGUID() As String
@@ -285,7 +285,7 @@ Partial Public Class frmIcon
     ''' <remarks>
     ''' ドラッグの起点を記録する。ゲーム中は左クリックでアイコンに当たり、Ctrlキーが押されていれば近くのアイコンをくっつける。
     ''' </remarks>
-    Private Sub pbxBackImg_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub pbxIcon_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
         m_pointMouse = e.Location
         m_bIsMouseDownRight = (e.Button And MouseButtons.Right) = MouseButtons.Right
 
@@ -305,7 +305,7 @@ Partial Public Class frmIcon
     ''' <remarks>
     ''' アイコンの移動を行う。
     ''' </remarks>
-    Private Sub pbxBackImg_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles pbxIcon.MouseMove
+    Private Sub pbxIcon_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles pbxIcon.MouseMove
         If (e.Button And MouseButtons.Left) = MouseButtons.Left Then
             ' The tile moves by the pointer's offset from where the button went down. The same
             ' delta goes to MoveCluster so the tiles it moves keep their spacing.

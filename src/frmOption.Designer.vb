@@ -22,32 +22,32 @@ Partial Class frmOption
     'コード エディターを使って変更しないでください。
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-        Me.ckbxGroupDlgShowFirst = New System.Windows.Forms.CheckBox()
-        Me.bntOK = New System.Windows.Forms.Button()
+        Me.ckbxGroupDlgNotShowFirst = New System.Windows.Forms.CheckBox()
+        Me.btnOK = New System.Windows.Forms.Button()
         Me.btnCancel = New System.Windows.Forms.Button()
         Me.Label11 = New System.Windows.Forms.Label()
         Me.cmbxHotKey = New System.Windows.Forms.ComboBox()
         Me.Label10 = New System.Windows.Forms.Label()
         Me.SuspendLayout()
         '
-        'ckbxGroupDlgShowFirst
+        'ckbxGroupDlgNotShowFirst
         '
-        Me.ckbxGroupDlgShowFirst.AutoSize = True
-        Me.ckbxGroupDlgShowFirst.Location = New System.Drawing.Point(12, 12)
-        Me.ckbxGroupDlgShowFirst.Name = "ckbxGroupDlgShowFirst"
-        Me.ckbxGroupDlgShowFirst.Size = New System.Drawing.Size(193, 16)
-        Me.ckbxGroupDlgShowFirst.TabIndex = 0
-        Me.ckbxGroupDlgShowFirst.Text = "起動時にグループ画面を表示しない"
-        Me.ckbxGroupDlgShowFirst.UseVisualStyleBackColor = True
+        Me.ckbxGroupDlgNotShowFirst.AutoSize = True
+        Me.ckbxGroupDlgNotShowFirst.Location = New System.Drawing.Point(12, 12)
+        Me.ckbxGroupDlgNotShowFirst.Name = "ckbxGroupDlgNotShowFirst"
+        Me.ckbxGroupDlgNotShowFirst.Size = New System.Drawing.Size(193, 16)
+        Me.ckbxGroupDlgNotShowFirst.TabIndex = 0
+        Me.ckbxGroupDlgNotShowFirst.Text = "起動時にグループ画面を表示しない"
+        Me.ckbxGroupDlgNotShowFirst.UseVisualStyleBackColor = True
         '
-        'bntOK
+        'btnOK
         '
-        Me.bntOK.Location = New System.Drawing.Point(80, 88)
-        Me.bntOK.Name = "bntOK"
-        Me.bntOK.Size = New System.Drawing.Size(75, 23)
-        Me.bntOK.TabIndex = 4
-        Me.bntOK.Text = "OK"
-        Me.bntOK.UseVisualStyleBackColor = True
+        Me.btnOK.Location = New System.Drawing.Point(80, 88)
+        Me.btnOK.Name = "btnOK"
+        Me.btnOK.Size = New System.Drawing.Size(75, 23)
+        Me.btnOK.TabIndex = 4
+        Me.btnOK.Text = "OK"
+        Me.btnOK.UseVisualStyleBackColor = True
         '
         'btnCancel
         '
@@ -88,7 +88,7 @@ Partial Class frmOption
         '
         'frmOption
         '
-        Me.AcceptButton = Me.bntOK
+        Me.AcceptButton = Me.btnOK
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 12.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.CancelButton = Me.btnCancel
@@ -97,8 +97,8 @@ Partial Class frmOption
         Me.Controls.Add(Me.cmbxHotKey)
         Me.Controls.Add(Me.Label10)
         Me.Controls.Add(Me.btnCancel)
-        Me.Controls.Add(Me.bntOK)
-        Me.Controls.Add(Me.ckbxGroupDlgShowFirst)
+        Me.Controls.Add(Me.btnOK)
+        Me.Controls.Add(Me.ckbxGroupDlgNotShowFirst)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
         Me.Name = "frmOption"
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
@@ -107,8 +107,8 @@ Partial Class frmOption
         Me.PerformLayout()
 
     End Sub
-    Friend WithEvents ckbxGroupDlgShowFirst As System.Windows.Forms.CheckBox
-    Friend WithEvents bntOK As System.Windows.Forms.Button
+    Friend WithEvents ckbxGroupDlgNotShowFirst As System.Windows.Forms.CheckBox
+    Friend WithEvents btnOK As System.Windows.Forms.Button
     Friend WithEvents btnCancel As System.Windows.Forms.Button
     Friend WithEvents Label11 As System.Windows.Forms.Label
     Friend WithEvents cmbxHotKey As System.Windows.Forms.ComboBox

@@ -1,6 +1,6 @@
 Public Class frmOption
     Private Sub frmOption_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
-        ckbxGroupDlgShowFirst.Checked = My.Settings.GroupDlgNotShowFirst
+        ckbxGroupDlgNotShowFirst.Checked = My.Settings.GroupDlgNotShowFirst
 
         ' Codes 65 to 90 are the letters A to Z; a saved HotKey outside them leaves nothing
         ' selected.
@@ -12,7 +12,7 @@ Public Class frmOption
         Next
     End Sub
 
-    Private Sub bntOK_Click(sender As System.Object, e As System.EventArgs) Handles bntOK.Click
+    Private Sub btnOK_Click(sender As System.Object, e As System.EventArgs) Handles btnOK.Click
         Me.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.Close()
     End Sub

@@ -816,9 +816,8 @@ Public Class frmToyLauncher
     Public Sub ShowOptionDialog()
         Dim frm As New frmOption
         If frm.ShowDialog(Me) = DialogResult.OK Then
-            ' Checked is stored as GroupDlgNotShowFirst; at start a True value hides the group
-            ' selector.
-            My.Settings.GroupDlgNotShowFirst = frm.ckbxGroupDlgShowFirst.Checked
+            ' At start a True value hides the group selector.
+            My.Settings.GroupDlgNotShowFirst = frm.ckbxGroupDlgNotShowFirst.Checked
             ' Asc takes the code of the selected item's first character; for A to Z and 0 to 9
             ' this equals the Keys value.
             My.Settings.HotKey = Asc(frm.cmbxHotKey.Items.Item(frm.cmbxHotKey.SelectedIndex))

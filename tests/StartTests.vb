@@ -49,7 +49,7 @@ Public Class StartTests
         Answer(Sub() Tiles(launcher)(0).tsmiOption.PerformClick(),
                Sub(dlg As Form)
                    Dim opt = CType(dlg, frmOption)
-                   opt.ckbxGroupDlgShowFirst.Checked = True
+                   opt.ckbxGroupDlgNotShowFirst.Checked = True
                    opt.cmbxHotKey.SelectedIndex = 1 ' B
                    Click(opt, "OK")
                End Sub)
