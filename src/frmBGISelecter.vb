@@ -25,14 +25,14 @@ Public Class frmBGISelecter
     End Sub
 
     Public Sub DisplayBGIIcon(strFilePath As String)
-        Dim strFileName As String
+        Dim strImageKey As String
 
         If (Not IO.File.Exists(strFilePath)) Then
             ' A missing file gets the key NoImage, which this class never adds, so that item has
             ' no icon.
-            strFileName = "NoImage"
+            strImageKey = "NoImage"
         Else
-            strFileName = strFilePath
+            strImageKey = strFilePath
         End If
 
         Dim strShortFileName As String = System.IO.Path.GetFileName(strFilePath)
@@ -42,14 +42,14 @@ Public Class frmBGISelecter
             ' Images are keyed by full path, so a file listed twice shares one bitmap.
             If Not Me.ImageList1.Images.ContainsKey(strFilePath) Then
                 ' The list keeps a copy, so the file is closed again.
-                Using Bimp As New Bitmap(strFilePath)
-                    Me.ImageList1.Images.Add(strFilePath, New Bitmap(Bimp))
+                Using bmp As New Bitmap(strFilePath)
+                    Me.ImageList1.Images.Add(strFilePath, New Bitmap(bmp))
                 End Using
             End If
         End If
 
         Dim lvi As ListViewItem
-        lvi = Me.lvBGI.Items.Add(strShortFileName, strFileName)
+        lvi = Me.lvBGI.Items.Add(strShortFileName, strImageKey)
 
         ' Sub item 1 holds the full path that ItemDrag reads back.
         lvi.SubItems.Add(strFilePath)

@@ -570,13 +570,13 @@ Partial Public Class frmIcon
     ''' <summary>Aboutダイアログ表示</summary>
     ''' <remarks></remarks>
     Private Sub tsmiAbout_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsmiAbout.Click
-        Dim frmAbout As New frmAbout
+        Dim dlgAbout As New frmAbout
 
-        frmAbout.ToyLauncher = m_frmToyLauncher
+        dlgAbout.ToyLauncher = m_frmToyLauncher
         ' The dialog is owned by the launcher form and is disposed here, because ShowDialog does
         ' not dispose it.
-        frmAbout.ShowDialog(m_frmToyLauncher)
-        frmAbout.Dispose()
+        dlgAbout.ShowDialog(m_frmToyLauncher)
+        dlgAbout.Dispose()
     End Sub
 
     Private Sub tsmiEndToyLauncher_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsmiEndToyLauncher.Click
@@ -584,16 +584,16 @@ Partial Public Class frmIcon
     End Sub
 
     Private Sub tsmiSameBGIAll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsmiSameBGIAll.Click
-        For Each frmIcon As frmIcon In m_frmToyLauncher.listIcons
-            If frmIcon Is Me Then
+        For Each frm As frmIcon In m_frmToyLauncher.listIcons
+            If frm Is Me Then
                 Continue For
             End If
             ' Every other tile gets the same path. An empty path clears their backgrounds and
             ' attributes.
-            frmIcon.m_strBGImagePath = m_strBGImagePath
-            frmIcon.thisXmlElm.SetAttribute("BGImagePath", m_strBGImagePath)
+            frm.m_strBGImagePath = m_strBGImagePath
+            frm.thisXmlElm.SetAttribute("BGImagePath", m_strBGImagePath)
             ' All tiles share this one Image object rather than each holding its own copy.
-            frmIcon.pbxIcon.Image = pbxIcon.Image
+            frm.pbxIcon.Image = pbxIcon.Image
         Next
     End Sub
 

@@ -372,14 +372,14 @@ Public Class frmToyLauncher
     ''' <summary>
     ''' 指定されたXMLエレメントに登録されてるアイコンを表示
     ''' </summary>
-    ''' <param name="xmlElmRoot"></param>
+    ''' <param name="xmlElmGroup"></param>
     ''' <remarks></remarks>
-    Public Sub LoadIcons(ByVal xmlElmRoot As Xml.XmlElement)
+    Public Sub LoadIcons(ByVal xmlElmGroup As Xml.XmlElement)
         ' Clears the list without closing forms; callers close the old ones first through
         ' DisplayOffIconsAll.
         m_listIcons.Clear()
 
-        For Each xmlElm As Xml.XmlElement In xmlElmRoot.ChildNodes
+        For Each xmlElm As Xml.XmlElement In xmlElmGroup.ChildNodes
             Dim frmIcon1 As New frmIcon
             frmIcon1.thisXmlElm = xmlElm
             frmIcon1.thisGUID = xmlElm.GetAttribute("GUID")
@@ -522,44 +522,43 @@ Public Class frmToyLauncher
         ' by a later one; the last match decides where it ends.
         For Each frm As frmIcon In m_listIcons
             If frmSender.thisGUID <> frm.thisGUID Then
-                Dim nWidthHalf, nHeightHalf As Integer
-                ' nWidthHalf and nHeightHalf hold the midpoint of the edge of frm being tested,
-                ' not half sizes; here it is the middle of frm's bottom edge.
-                nWidthHalf = frm.Location.X + frm.Width \ 2
-                nHeightHalf = frm.Location.Y + frm.Height
+                Dim nEdgeCenterX, nEdgeCenterY As Integer
+                ' The middle of the edge of frm being tested; here its bottom edge.
+                nEdgeCenterX = frm.Location.X + frm.Width \ 2
+                nEdgeCenterY = frm.Location.Y + frm.Height
 
                 ' frmSenderの上辺とfrmの下辺が接近
-                If frmSender.Location.X <= nWidthHalf AndAlso frmSender.Location.X + frmSender.Width >= nWidthHalf Then
-                    If frmSender.Location.Y - nStickMarginOut <= nHeightHalf AndAlso frmSender.Location.Y + nStickMarginIn >= nHeightHalf Then
+                If frmSender.Location.X <= nEdgeCenterX AndAlso frmSender.Location.X + frmSender.Width >= nEdgeCenterX Then
+                    If frmSender.Location.Y - nStickMarginOut <= nEdgeCenterY AndAlso frmSender.Location.Y + nStickMarginIn >= nEdgeCenterY Then
                         frm.Location = New Point(frmSender.Location.X, frmSender.Location.Y - frm.Height)
                     End If
                 End If
 
-                nWidthHalf = frm.Location.X + frm.Width \ 2
-                nHeightHalf = frm.Location.Y
+                nEdgeCenterX = frm.Location.X + frm.Width \ 2
+                nEdgeCenterY = frm.Location.Y
                 ' frmSenderの下辺とfrmの上辺が接近
-                If frmSender.Location.X <= nWidthHalf AndAlso frmSender.Location.X + frmSender.Width >= nWidthHalf Then
-                    If frmSender.Location.Y + frmSender.Height - nStickMarginIn <= nHeightHalf AndAlso frmSender.Location.Y + frmSender.Height + nStickMarginOut >= nHeightHalf Then
+                If frmSender.Location.X <= nEdgeCenterX AndAlso frmSender.Location.X + frmSender.Width >= nEdgeCenterX Then
+                    If frmSender.Location.Y + frmSender.Height - nStickMarginIn <= nEdgeCenterY AndAlso frmSender.Location.Y + frmSender.Height + nStickMarginOut >= nEdgeCenterY Then
                         ' The offset uses frm's own height, so the icons touch edge to edge only
                         ' when both are equally tall; the side snaps do the same with widths.
                         frm.Location = New Point(frmSender.Location.X, frmSender.Location.Y + frm.Height)
                     End If
                 End If
 
-                nWidthHalf = frm.Location.X + frm.Width
-                nHeightHalf = frm.Location.Y + frm.Height \ 2
+                nEdgeCenterX = frm.Location.X + frm.Width
+                nEdgeCenterY = frm.Location.Y + frm.Height \ 2
                 ' frmSenderの左辺とfrmの右辺が接近
-                If frmSender.Location.X - nStickMarginOut <= nWidthHalf AndAlso frmSender.Location.X + nStickMarginIn >= nWidthHalf Then
-                    If frmSender.Location.Y <= nHeightHalf AndAlso frmSender.Location.Y + frmSender.Height >= nHeightHalf Then
+                If frmSender.Location.X - nStickMarginOut <= nEdgeCenterX AndAlso frmSender.Location.X + nStickMarginIn >= nEdgeCenterX Then
+                    If frmSender.Location.Y <= nEdgeCenterY AndAlso frmSender.Location.Y + frmSender.Height >= nEdgeCenterY Then
                         frm.Location = New Point(frmSender.Location.X - frm.Width, frmSender.Location.Y)
                     End If
                 End If
 
-                nWidthHalf = frm.Location.X
-                nHeightHalf = frm.Location.Y + frm.Height \ 2
+                nEdgeCenterX = frm.Location.X
+                nEdgeCenterY = frm.Location.Y + frm.Height \ 2
                 ' frmSenderの右辺とfrmの左辺が接近
-                If frmSender.Location.X + frmSender.Width - nStickMarginIn <= nWidthHalf AndAlso frmSender.Location.X + frmSender.Width + nStickMarginOut >= nWidthHalf Then
-                    If frmSender.Location.Y <= nHeightHalf AndAlso frmSender.Location.Y + frmSender.Height >= nHeightHalf Then
+                If frmSender.Location.X + frmSender.Width - nStickMarginIn <= nEdgeCenterX AndAlso frmSender.Location.X + frmSender.Width + nStickMarginOut >= nEdgeCenterX Then
+                    If frmSender.Location.Y <= nEdgeCenterY AndAlso frmSender.Location.Y + frmSender.Height >= nEdgeCenterY Then
                         frm.Location = New Point(frmSender.Location.X + frm.Width, frmSender.Location.Y)
                     End If
                 End If
