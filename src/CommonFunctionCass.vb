@@ -23,7 +23,6 @@ Public Class CommonFunctionCass
 
     Public Shared Sub LaunchProgram(ByVal strProgramPath As String, ByVal strArguments As String)
         Dim infLaunched As New ProcessStartInfo
-        Dim procLaunched As Process
 
         '' Set Launch Program and Arguments
         infLaunched.FileName = strProgramPath
@@ -33,7 +32,7 @@ Public Class CommonFunctionCass
         ' the caller.
         Try
             '' Launch Program
-            procLaunched = Process.Start(infLaunched)
+            Process.Start(infLaunched)
         Catch exp As Exception
             MsgBox(exp.Message, MsgBoxStyle.Critical, "プログラム実行エラー")
         End Try

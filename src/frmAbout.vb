@@ -44,21 +44,19 @@ Public Class frmAbout
     End Sub
 
     Private Sub lblURL_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lblURL.Click
-        Dim ex As Exception
         Try
             ' Process.Start hands the label text to the shell's default handler; any failure shows
             ' a message with the address instead of throwing.
             System.Diagnostics.Process.Start(Me.lblURL.Text)
-        Catch ex
+        Catch ex As Exception
             MsgBox("起動に失敗しました。" & vbCrLf & Me.lblURL.Text)
         End Try
     End Sub
 
     Private Sub lblURLHelp_LinkClicked(sender As System.Object, e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lblURLHelp.LinkClicked
-        Dim ex As Exception
         Try
             System.Diagnostics.Process.Start(Me.lblURLHelp.Text)
-        Catch ex
+        Catch ex As Exception
             MsgBox("起動に失敗しました。" & vbCrLf & Me.lblURLHelp.Text)
         End Try
 

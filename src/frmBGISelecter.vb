@@ -74,7 +74,7 @@ Public Class frmBGISelecter
             Next
 
             Dim obj As New System.Windows.Forms.DataObject(System.Windows.Forms.DataFormats.FileDrop, strFiles)
-            Dim de As System.Windows.Forms.DragDropEffects = Me.lvBGI.DoDragDrop(obj, System.Windows.Forms.DragDropEffects.All)
+            Me.lvBGI.DoDragDrop(obj, System.Windows.Forms.DragDropEffects.All)
         End If
 
     End Sub

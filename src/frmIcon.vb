@@ -507,7 +507,7 @@ Partial Public Class frmIcon
             ' The loop stops at the first index i where i+1 characters plus ".." are too wide, so
             ' only i characters are kept. For example, if "Calcu.." is the first prefix too wide,
             ' i is 4 and the label becomes "Calc..". When i is 0 the label is just "..".
-            strProgram = strProgram.Substring(0, i + 1 - 1) & ".."
+            strProgram = strProgram.Substring(0, i) & ".."
             sSize = TextRenderer.MeasureText(e.Graphics, strProgram, Me.Font)
         End If
 
@@ -524,7 +524,7 @@ Partial Public Class frmIcon
         udtProcessInfo.Arguments = strArguments
         Try
             ' The started process is not kept or waited on.
-            Dim udtProcess As Process = Process.Start(udtProcessInfo)
+            Process.Start(udtProcessInfo)
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, "プログラム実行エラー")
         End Try

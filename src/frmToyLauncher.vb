@@ -882,7 +882,6 @@ Public Class frmToyLauncher
         Me.DisplayOffIconsAll()
 
         ' Icons return to the positions last written by SaveIcons.
-        Dim xmlElm As Xml.XmlElement = m_xmlElmGroupNow
-        Me.LoadIcons(xmlElm)
+        Me.LoadIcons(m_xmlElmGroupNow)
     End Sub
 End Class
