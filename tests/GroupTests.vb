@@ -27,8 +27,8 @@ Public Class GroupTests
             Assert.Equal(CType(groups.tcGroup.SelectedTab.Tag, XmlElement), Tiles(launcher).Single().thisXmlElm.ParentNode)
         Next
         Assert.Equal({"警告"}, Answer(Sub() groups.tsmiGroupAdd.PerformClick(), "OK"))
-        Assert.Equal(4, groups.tcGroup.TabCount)
-        Assert.Equal(4, launcher.xmlDocLauncher.DocumentElement.ChildNodes.Count)
+        Assert.Equal(AppConstClass.STANDARD_GROUP_LIMIT, groups.tcGroup.TabCount)
+        Assert.Equal(AppConstClass.STANDARD_GROUP_LIMIT, launcher.xmlDocLauncher.DocumentElement.ChildNodes.Count)
     End Sub
 
     <Fact>
@@ -38,7 +38,7 @@ Public Class GroupTests
         IO.File.WriteAllText(LauncherFile(), "<DOC>" & String.Concat(Enumerable.Range(1, 5).Select(Function(i) "<Group Name=""G" & i & """>" & icon & "</Group>")) & "</DOC>")
         Dim launcher = Start(False)
         Dim groups = GroupWindow(launcher)
-        Assert.Equal(4, groups.tcGroup.TabCount)
+        Assert.Equal(AppConstClass.STANDARD_GROUP_LIMIT, groups.tcGroup.TabCount)
         For i = 1 To 3
             Answer(Sub() groups.tsmiGroupDelete.PerformClick(), "OK")
         Next
