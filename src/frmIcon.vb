@@ -18,7 +18,7 @@ Partial Public Class frmIcon
     Private m_bCtrlKey As Boolean = False   'Ctrlが押されたか表すフラグ
     Private m_bGameDead As Boolean = False  'ゲームでアイコンが寝ているか表すフラグ
     Private m_pLocationReserved As Point     'ゲームでゲーム開始時の画像表示位置
-    Private m_nGameMotionKind As Integer    'ゲームでアイコンの動作種別（0:動く, 1:動かない）
+    Private m_nGameMotionKind As Integer    'ゲームでアイコンの動作種別（0:蚊, 1:芋虫, 2:飛蝗, 3:甲虫）
     Private m_nGameHitCount As Integer       'ゲームで一度アイコンに触れた時に表示位置を変える回数
 
     Public Sub New()
